@@ -62,6 +62,7 @@ Public Class mainForm
     Select Case My.Application.CommandLineArgs.Count
 
       Case 0
+        δειξεΦορμαΓιαΑΦΜ()
         εκκινησηΛηψης()
       Case 1
         ProgressBar1.Style = ProgressBarStyle.Marquee
@@ -499,7 +500,7 @@ Public Class mainForm
 
             Dim y = Year(FileDateTime(f))
             Dim mH = Strings.Right("0" & CStr(Month(FileDateTime(f))), 2)
-            Dim dd = Strings.Right("0" & CStr(Day(FileDateTime(f))), 2)
+            Dim dd = Strings.Right("0" & CStr(DateAndTime.Day(FileDateTime(f))), 2)
             Dim hh = Strings.Right("0" & CStr(Hour(FileDateTime(f))), 2)
             Dim mm = Strings.Right("0" & CStr(Minute(FileDateTime(f))), 2)
 
