@@ -28,8 +28,8 @@ Module mdl_readWriteText
             Dim temp = FS.Read(b, 0, b.Length)
             Dim str As String
             While temp <> 0
-                ' Each chunk is decoded as UTF-16 little-endian.
-                str = System.Text.Encoding.Unicode.GetString(b, 0, temp)
+                ' Each chunk is decoded from code page 1253, in which ProcessWrite writes.
+                str = System.Text.Encoding.GetEncoding(1253).GetString(b, 0, temp)
                 sb.Append(str)
                 temp = FS.Read(b, 0, b.Length)
             End While

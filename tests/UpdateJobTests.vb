@@ -43,6 +43,7 @@ Public Class UpdateJobTests
     Assert.Equal(New DateTime(2026, 11, 15, 8, 0, 0), File.GetLastWriteTime(older))
     Assert.Equal("current report", File.ReadAllText(current))
     Assert.Empty(Directory.GetFiles(ProgramFolder, "*.deploy", SearchOption.AllDirectories))
+    Assert.Contains("ολοκληρώθηκε----", mdl_readWriteText.ProcessRead(Path.Combine(ProgramFolder, "log.txt")))
   End Sub
 
   <Fact>
