@@ -14,13 +14,14 @@ Public Class mainForm
 
   Private _serverSQLPCName As String = My.Computer.Name()
   Private sysDisk As String = Environment.GetEnvironmentVariable("SystemDrive").ToString
-  Dim _logtxt As String = _ΦακελοςAdaWeb() & "\log.txt"
+  Dim _logtxt As String
 
   Sub New()
 
     InitializeComponent()
 
     _ονομαΠρογραμματος = sysDisk & _ονομαΠρογραμματος
+    _logtxt = _ΦακελοςAdaWeb() & "\log.txt"
 
     If File.Exists(_logtxt) Then
       File.Delete(_logtxt)

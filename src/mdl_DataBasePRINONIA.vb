@@ -16,9 +16,9 @@ Module mdl_DataBasePRINONIA
             ' take several seconds.
             Dim instance As SqlDataSourceEnumerator = SqlDataSourceEnumerator.Instance
             Dim τοπικάInstances As DataTable = instance.GetDataSources()
-            My.Forms.mainForm._logFile($"Βρέθηκαν {τοπικάInstances.Rows.Count.ToString()} instances:", True)
+            CType(Application.OpenForms("mainForm"), mainForm)._logFile($"Βρέθηκαν {τοπικάInstances.Rows.Count.ToString()} instances:", True)
             For Each R As DataRow In τοπικάInstances.Rows
-                My.Forms.mainForm._logFile($"  {R("ServerName").ToString()}\{R("InstanceName").ToString()}", True)
+                CType(Application.OpenForms("mainForm"), mainForm)._logFile($"  {R("ServerName").ToString()}\{R("InstanceName").ToString()}", True)
             Next
             Dim currentServerName As String = LCase(My.Computer.Name)
             For Each R As DataRow In τοπικάInstances.Rows
@@ -27,7 +27,7 @@ Module mdl_DataBasePRINONIA
                     Dim instName As String = ""
                     If Not R("InstanceName") Is Nothing Then
                         instName = R("InstanceName").ToString()
-                        My.Forms.mainForm._logFile($"  {x}\{instName}", True)
+                        CType(Application.OpenForms("mainForm"), mainForm)._logFile($"  {x}\{instName}", True)
                         If LCase(instName) = LCase(instanceName) Then
                             __serverName = x
                             υπαρχειInstancePRINONIA = True
@@ -36,9 +36,9 @@ Module mdl_DataBasePRINONIA
                     End If
                 End If
             Next
-            My.Forms.mainForm._logFile("  δεν βρέθηκε τοπικό instance", True)
+            CType(Application.OpenForms("mainForm"), mainForm)._logFile("  δεν βρέθηκε τοπικό instance", True)
         Catch ex As Exception
-            My.Forms.mainForm._logFile("Δεν βρέθηκε κανένα instance", True)
+            CType(Application.OpenForms("mainForm"), mainForm)._logFile("Δεν βρέθηκε κανένα instance", True)
             MsgBox(ex.ToString)
         End Try
     End Function
