@@ -82,11 +82,11 @@ Public Class mainForm
     Dim ΟνομαΑρχειου_MS As String = My.Application.CommandLineArgs(0).ToString
     If ΟνομαΑρχειου_MS = "SQLEXPR_x64_ENU.exe.deploy" Then
 
-      If Not IO.Directory.Exists("\dc\PrinoniaWeb\Setups\") Then
-        IO.Directory.CreateDirectory("\dc\PrinoniaWeb\Setups\")
+      If Not IO.Directory.Exists(_ΦακελοςAdaWeb() & "\Setups\") Then
+        IO.Directory.CreateDirectory(_ΦακελοςAdaWeb() & "\Setups\")
       End If
 
-      Dim SqlSetupLocal As String = "\dc\PrinoniaWeb\Setups\SQLEXPR_x64_ENU.exe"
+      Dim SqlSetupLocal As String = _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_x64_ENU.exe"
 
       If Not File.Exists(SqlSetupLocal) Then
         downloadFromHTTP(ΟνομαΑρχειου_MS, SqlSetupLocal, True, True)

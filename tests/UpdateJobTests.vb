@@ -33,7 +33,7 @@ Public Class UpdateJobTests
       server.Serve("Adam2.bak", "new backup")
       server.Serve("Invoice.rpt", "new report")
 
-      Assert.Equal(0, RunPelraTec())
+      Assert.Equal(0, RunPelraTec(""))
     End Using
 
     Dim program = Path.Combine(ProgramFolder, "PrinoniaWeb.exe")
@@ -53,13 +53,24 @@ Public Class UpdateJobTests
 
     Using server As New UpdateServer()
       server.Serve("SQLEXPR_x64_ENU.exe", "first setup")
-      Assert.Equal(0, RunPelraTec("SQLEXPR_x64_ENU.exe.deploy"))
+      Assert.Equal(0, RunPelraTec("", "SQLEXPR_x64_ENU.exe.deploy"))
       Assert.Equal("first setup", File.ReadAllText(setup))
 
       server.Serve("SQLEXPR_x64_ENU.exe", "second setup")
-      Assert.Equal(0, RunPelraTec("SQLEXPR_x64_ENU.exe.deploy"))
+      Assert.Equal(0, RunPelraTec("", "SQLEXPR_x64_ENU.exe.deploy"))
     End Using
     Assert.Equal("first setup", File.ReadAllText(setup))
+  End Sub
+
+  <Fact>
+  Public Sub SingleFileGoesToTheProgramFolderOnTheSystemDrive()
+    Dim systemDrive = Path.Combine(Path.GetTempPath(), "pelratec-drive-" & Guid.NewGuid().ToString("N"))
+    Using server As New UpdateServer()
+      server.Serve("SQLEXPR_x64_ENU.exe", "setup")
+      Assert.Equal(0, RunPelraTec(systemDrive, "SQLEXPR_x64_ENU.exe.deploy"))
+    End Using
+    Assert.Equal("setup", File.ReadAllText(Path.Combine(systemDrive, "dc", "PrinoniaWeb", "Setups", "SQLEXPR_x64_ENU.exe")))
+    Directory.Delete(systemDrive, True)
   End Sub
 
   ''' <summary>A clean program folder with an afm.txt, so that the ΑΦΜ dialog stays shut, and with
@@ -77,10 +88,10 @@ Public Class UpdateJobTests
     File.SetLastWriteTime(fileName, lastWrite)
   End Sub
 
-  Private Shared Function RunPelraTec(ParamArray args As String()) As Integer
-    ' The start command of the README; env passes SystemDrive empty, which ProcessStartInfo would drop.
+  Private Shared Function RunPelraTec(systemDrive As String, ParamArray args As String()) As Integer
+    ' The start command of the README; env passes SystemDrive even when empty, which ProcessStartInfo would drop.
     Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PelraTec.exe")
-    Dim start As New ProcessStartInfo("env", $"SystemDrive= MONO_IOMAP=all mono ""{exe}"" {String.Join(" ", args)}")
+    Dim start As New ProcessStartInfo("env", $"SystemDrive=""{systemDrive}"" MONO_IOMAP=all mono ""{exe}"" {String.Join(" ", args)}")
     start.UseShellExecute = False
     Using run = Process.Start(start)
       If Not run.WaitForExit(90000) Then
