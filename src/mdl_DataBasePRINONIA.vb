@@ -99,10 +99,10 @@ Module mdl_DataBasePRINONIA
                 myConnection.Open()
             End If
 
-            rowsAffected = myCommand.ExecuteNonQuery()
+            Dim scalar As Object = myCommand.ExecuteScalar()
             Dim resultScaler As String
             Try
-                resultScaler = myCommand.ExecuteScalar.ToString()
+                resultScaler = scalar.ToString()
             Catch ex As Exception
                 resultScaler = ""
             End Try
