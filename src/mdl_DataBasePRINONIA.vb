@@ -169,10 +169,10 @@ Module mdl_DataBasePRINONIA
                     For i As Integer = 0 To dbs.Length - 1
                         If Path.GetFileNameWithoutExtension(dbs(i)) = _newPRINONIAName Then
                             _newPRINONIAName &= i.ToString
-                        Else
-                            Exit Do
+                            Continue Do
                         End If
                     Next
+                    Exit Do
                 Loop
             End If
             Dim fullInstanceName As String = $".\{instanceName}"
