@@ -335,7 +335,7 @@ Public Class mainForm
       If Directory.Exists(_ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019") Then
         AddText("Ξεκίναει η εγκατάσταση του sql2019 από τον φάκελο " & _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019")
 
-        Dim SQLEXPR_2019_arg = String.Format("/QS /ACTION=install /FEATURES=SQL /INSTANCENAME=ADAWEB /SQLSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /SQLSYSADMINACCOUNTS={0}BUILTIN\Administrators{0} /AGTSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /TCPENABLED=1 /NPENABLED=1 /IACCEPTSQLSERVERLICENSETERMS /SECURITYMODE=SQL /SAPWD=SA_PASSWORD_PLACEHOLDER /SQLCOLLATION=Greek_CI_AI", Chr(Asc("""")))
+        Dim SQLEXPR_2019_arg = String.Format("/QS /ACTION=install /FEATURES=SQL /INSTANCENAME=ADAWEB /SQLSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /SQLSYSADMINACCOUNTS={0}BUILTIN\Administrators{0} /AGTSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /TCPENABLED=1 /NPENABLED=1 /IACCEPTSQLSERVERLICENSETERMS /SECURITYMODE=SQL /SAPWD={1} /SQLCOLLATION=Greek_CI_AI", Chr(Asc("""")), "Sa#" & Guid.NewGuid.ToString("N"))
         Dim processSetup As New ProcessStartInfo(SQLEXPR_2019_setup, SQLEXPR_2019_arg)
         processSetup.UseShellExecute = True
         Dim ps = New Process()
