@@ -73,8 +73,8 @@ Public Class UpdateJobTests
     Directory.Delete(systemDrive, True)
   End Sub
 
-  ''' <summary>A clean program folder with an afm.txt, so that the ΑΦΜ dialog stays shut, and with
-  ''' connections.xml, so that the database step is skipped.</summary>
+  ''' <summary>A clean program folder with an afm.txt, so that the ΑΦΜ dialog stays shut, and, when
+  ''' asked, with connections.xml, so that the database step is skipped.</summary>
   Private Shared Sub PrepareProgramFolder(withConnections As Boolean)
     If Directory.Exists(ProgramFolder) Then Directory.Delete(ProgramFolder, True)
     Directory.CreateDirectory(ProgramFolder)
