@@ -52,7 +52,6 @@ Public Class mainForm
 
     Catch ex As Exception
       MsgBox(ex.ToString)
-      Exit Try
     End Try
 
   End Sub
@@ -68,10 +67,9 @@ Public Class mainForm
       Case 1
         ProgressBar1.Style = ProgressBarStyle.Marquee
 
-        Dim ThreadLogos As Thread = Nothing
-        ThreadLogos = New Thread(AddressOf ληψηΜονοΕνος)
-        ThreadLogos.IsBackground = True
-        ThreadLogos.Start()
+        Dim ThreadΛηψης As New Thread(AddressOf ληψηΜονοΕνος)
+        ThreadΛηψης.IsBackground = True
+        ThreadΛηψης.Start()
 
     End Select
 
@@ -99,10 +97,9 @@ Public Class mainForm
 
   Private Sub εκκινησηΛηψης()
 
-    Dim ThreadLogos As Thread = Nothing
-    ThreadLogos = New Thread(AddressOf ληψηDeploysTask)
-    ThreadLogos.IsBackground = True
-    ThreadLogos.Start()
+    Dim ThreadΛηψης As New Thread(AddressOf ληψηDeploysTask)
+    ThreadΛηψης.IsBackground = True
+    ThreadΛηψης.Start()
 
   End Sub
 
@@ -130,7 +127,7 @@ Public Class mainForm
     Me.ProgressBar1.Value += t
   End Sub
 
-  Private Sub δημιουργια_connecionsXML(instanceName As String)
+  Private Sub δημιουργια_connectionsXML(instanceName As String)
     AddText("Αναζήτηση SQL Server instance " & instanceName)
 
     If Not υπαρχειInstancePRINONIA(instanceName, _serverSQLPCName) Then
@@ -201,7 +198,6 @@ Public Class mainForm
     End With
 
     Const dtconStr_Table = 0 '0 το πρώτο table που προήλθε από το αρχείο .xml
-    Const tableId = 0
     Const tableDescription = "description"
     Const tableServer = "server"
     Const tableDatabase = "database"
@@ -209,23 +205,22 @@ Public Class mainForm
     Const tableUser = "user"
     Const tablePass = "pass"
 
-    If dsX.Tables(tableId).Rows.Count = 0 Then
+    If dsX.Tables(dtconStr_Table).Rows.Count = 0 Then
 
       Const pPrinoniaSch As String = "PRINONIA"
       Dim serverSqlInstance As String = _serverSQLPCName & "\" & instanceName
 
-      Dim ConStringPrinoniaMaster = New SqlConnection(φερεConnectionString(serverSqlInstance, pPrinoniaSch))
+      Dim ConnectionPrinonia = New SqlConnection(φερεConnectionString(serverSqlInstance, pPrinoniaSch))
       Try
-        Dim sqlCheckTable As String
-        sqlCheckTable = "Select count(*) from AppParams"
-        Dim r As Integer = SQLExecuteFromStringReturnFirstValueOrError(ConStringPrinoniaMaster.ConnectionString, sqlCheckTable, True, "0")
+        Dim sqlCheckTable As String = "Select count(*) from AppParams"
+        Dim r As Integer = SQLExecuteFromStringReturnFirstValueOrError(ConnectionPrinonia.ConnectionString, sqlCheckTable, True, "0")
 
         If r = 1 Then
 
           Dim rnew = dsX.Tables(dtconStr_Table).NewRow
-          rnew(tableDescription) = SQLExecuteFromStringReturnFirstValueOrError(ConStringPrinoniaMaster.ConnectionString, "select [Τίτλος1] from AppParams", True, "-")
-          rnew(tableServer) = ConStringPrinoniaMaster.DataSource
-          rnew(tableDatabase) = ConStringPrinoniaMaster.Database
+          rnew(tableDescription) = SQLExecuteFromStringReturnFirstValueOrError(ConnectionPrinonia.ConnectionString, "select [Τίτλος1] from AppParams", True, "-")
+          rnew(tableServer) = ConnectionPrinonia.DataSource
+          rnew(tableDatabase) = ConnectionPrinonia.Database
           rnew(tableWindowsAuth) = True
           rnew(tableUser) = String.Empty
           rnew(tablePass) = String.Empty
@@ -247,9 +242,7 @@ Public Class mainForm
       End
     End If
     AddText("Υπολογισμοί και προετοιμασία λήψης ...")
-    Dim x = λήψηΑρχειου_forDownloadXML()
-
-    If x = True Then
+    If λήψηΑρχειου_forDownloadXML() Then
       AddProgress(1)
 
       AddText("Έναρξη λήψης και ενημέρωση status")
@@ -277,7 +270,7 @@ Public Class mainForm
       If Not File.Exists(System.IO.Path.Combine(_ΦακελοςAdaWeb(), "connections.xml")) Then
         AddText("Το αρχείο συνδέσεων δεν βρέθηκε, θα δημιουργηθεί νέο αρχείο συνδέσεων...")
         currentTask = Task.Run(Sub()
-                                 δημιουργια_connecionsXML("adaweb")
+                                 δημιουργια_connectionsXML("adaweb")
                                End Sub)
         currentTask.Wait()
       End If
@@ -303,14 +296,14 @@ Public Class mainForm
 
   End Sub
 
-  Private Function εγκατάστασηSqlExpress2008r2WithTools(instanceName As String) As Boolean
+  Private Function εγκατάστασηSqlExpress2019(instanceName As String) As Boolean
     Try
 
       AddText("Εγκατάσταση νέου SQL Server instance " & instanceName)
       AddProgress(1)
 
-      Const sql2008R2ExprSetup = "\Setups\SQLEXPR_x64_ENU.exe"
-      Dim SQLEXPR_x64_ENU As String = _ΦακελοςAdaWeb() & sql2008R2ExprSetup
+      Const sqlExprSetup = "\Setups\SQLEXPR_x64_ENU.exe"
+      Dim SQLEXPR_x64_ENU As String = _ΦακελοςAdaWeb() & sqlExprSetup
 
       Dim SQLEXPR_2019_unpack As String = vbCrLf & _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_x64_ENU.exe /q /x:" & _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019" & vbCrLf
       Dim SQLEXPR_2019_setup As String = _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019\Setup.exe"
@@ -323,10 +316,10 @@ Public Class mainForm
       My.Computer.FileSystem.WriteAllText(_ΦακελοςAdaWeb() & "\Setups\unpack.bat", SQLEXPR_2019_unpack, False)
 
       AddText("Αποσυμπίεση του: " & SQLEXPR_x64_ENU)
-      Dim processCopy As New ProcessStartInfo(_ΦακελοςAdaWeb() & "\Setups\unpack.bat")
-      processCopy.UseShellExecute = True
+      Dim processUnpack As New ProcessStartInfo(_ΦακελοςAdaWeb() & "\Setups\unpack.bat")
+      processUnpack.UseShellExecute = True
       Dim pc = New Process()
-      pc.StartInfo = processCopy
+      pc.StartInfo = processUnpack
       pc.Start()
       pc.WaitForExit()
 
@@ -335,7 +328,7 @@ Public Class mainForm
       If Directory.Exists(_ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019") Then
         AddText("Ξεκίναει η εγκατάσταση του sql2019 από τον φάκελο " & _ΦακελοςAdaWeb() & "\Setups\SQLEXPR_2019")
 
-        Dim SQLEXPR_2019_arg = String.Format("/QS /ACTION=install /FEATURES=SQL /INSTANCENAME=ADAWEB /SQLSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /SQLSYSADMINACCOUNTS={0}BUILTIN\Administrators{0} /AGTSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /TCPENABLED=1 /NPENABLED=1 /IACCEPTSQLSERVERLICENSETERMS /SECURITYMODE=SQL /SAPWD={1} /SQLCOLLATION=Greek_CI_AI", Chr(Asc("""")), "Sa#" & Guid.NewGuid.ToString("N"))
+        Dim SQLEXPR_2019_arg = String.Format("/QS /ACTION=install /FEATURES=SQL /INSTANCENAME=ADAWEB /SQLSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /SQLSYSADMINACCOUNTS={0}BUILTIN\Administrators{0} /AGTSVCACCOUNT={0}NT AUTHORITY\Network Service{0} /TCPENABLED=1 /NPENABLED=1 /IACCEPTSQLSERVERLICENSETERMS /SECURITYMODE=SQL /SAPWD={1} /SQLCOLLATION=Greek_CI_AI", ControlChars.Quote, "Sa#" & Guid.NewGuid.ToString("N"))
         Dim processSetup As New ProcessStartInfo(SQLEXPR_2019_setup, SQLEXPR_2019_arg)
         processSetup.UseShellExecute = True
         Dim ps = New Process()
@@ -363,7 +356,7 @@ Public Class mainForm
     If αλλαγηΓραμμήςΜετά = True Then
       txt = String.Format("{0}: {1}{2}", Date.Now.ToString, κειμενο, vbCrLf)
     Else
-      txt = String.Format("{0}: {1}{2}", Date.Now.ToShortDateString, κειμενο, Chr(9))
+      txt = String.Format("{0}: {1}{2}", Date.Now.ToShortDateString, κειμενο, vbTab)
     End If
     mdl_readWriteText.ProcessWrite(_logtxt, txt)
   End Sub
@@ -430,11 +423,7 @@ Public Class mainForm
         Return False
       End Try
     Else
-      If File.Exists(αποDeploy) = False Then
-        Return False
-      Else
-        Return False
-      End If
+      Return False
     End If
 
   End Function
@@ -455,9 +444,7 @@ Public Class mainForm
     Try
 
       Const fnHTTP = "forDownload.xml.deploy"
-      Dim dl = downloadFromHTTP(fnHTTP, fnFTP, True, False)
-
-      If dl = True Then
+      If downloadFromHTTP(fnHTTP, fnFTP, True, False) Then
         Dim dsFTP As New DataSet()
         Const xmlTable As String = "files"
 
@@ -486,8 +473,7 @@ Public Class mainForm
   Private Sub ενημέρωσηΣτηλών_status_dateModify()
     Try
       For Each rFTP As DataRow In _dtFTP.Rows
-        Dim fn As Boolean = False
-        Dim fnDateModifyNew As String = rFTP("filename") & ".deploy"
+        Dim fnDeploy As String = rFTP("filename") & ".deploy"
 
         rFTP("status") = "to download"
 
@@ -495,9 +481,7 @@ Public Class mainForm
 
           Dim name = Path.GetFileName(f)
 
-          If name & ".deploy" = fnDateModifyNew Then
-
-            fn = True
+          If name & ".deploy" = fnDeploy Then
 
             Dim y = Year(FileDateTime(f))
             Dim mH = Strings.Right("0" & CStr(Month(FileDateTime(f))), 2)
@@ -506,8 +490,7 @@ Public Class mainForm
             Dim mm = Strings.Right("0" & CStr(Minute(FileDateTime(f))), 2)
 
             Dim dateModify_new = String.Format("{0}{1}{2}{3}{4}", CStr(y), mH, dd, hh, mm)
-            Dim fdatemodify As String = String.Empty
-            fdatemodify = rFTP("dateModify")
+            Dim fdatemodify As String = rFTP("dateModify")
             rFTP("dateModifyOld") = dateModify_new
 
             Try
@@ -576,7 +559,7 @@ Public Class mainForm
     _dtFTP.AcceptChanges()
   End Sub
 
-  Private Function downloadFromHTTP(fnHTTP As String, fnLocal As String, ΜεκΚαταγραφηΣτο_ληψειςLOG As Boolean, ΔιαγραφήΠροηγουμενουLOG As Boolean) As Boolean
+  Private Function downloadFromHTTP(fnHTTP As String, fnLocal As String, ΜεΚαταγραφηΣτο_ληψειςLOG As Boolean, ΔιαγραφήΠροηγουμενουLOG As Boolean) As Boolean
     Try
       If File.Exists(fnLocal) Then
         File.Delete(fnLocal)
@@ -584,7 +567,6 @@ Public Class mainForm
 
       Using client As New Net.WebClient
         client.DownloadFile(New Uri(_httpFullPath & fnHTTP), fnLocal)
-        client.Dispose()
         Return True
 
       End Using
@@ -616,8 +598,7 @@ Public Class mainForm
 
   Private Function φερεFnLocalFileName(rNew As DataRow) As String
     Try
-      Dim fn As String = String.Format("{0}{1}\{2}", _ΦακελοςAdaWeb(), rNew("subfolder"), rNew("fileName")) & ".deploy"
-      Return fn
+      Return String.Format("{0}{1}\{2}", _ΦακελοςAdaWeb(), rNew("subfolder"), rNew("fileName")) & ".deploy"
 
     Catch ex As Exception
       rNew("status") = "Πρόβλημα στην προετοιμασία του fullPathName αρχείου .deploy (fn): "
