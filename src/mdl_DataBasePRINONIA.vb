@@ -16,20 +16,20 @@ Module mdl_DataBasePRINONIA
             ' take several seconds.
             Dim instance As SqlDataSourceEnumerator = SqlDataSourceEnumerator.Instance
             Dim τοπικάInstances As DataTable = instance.GetDataSources()
-            CType(Application.OpenForms("mainForm"), mainForm)._logFile($"Βρέθηκαν {τοπικάInstances.Rows.Count.ToString()} instances:", True)
+            CType(Application.OpenForms("mainForm"), mainForm)._logFile($"Βρέθηκαν {τοπικάInstances.Rows.Count} instances:", True)
             For Each R As DataRow In τοπικάInstances.Rows
                 CType(Application.OpenForms("mainForm"), mainForm)._logFile($"  {R("ServerName").ToString()}\{R("InstanceName").ToString()}", True)
             Next
             Dim currentServerName As String = LCase(My.Computer.Name)
             For Each R As DataRow In τοπικάInstances.Rows
-                Dim x = LCase(R("ServerName").ToString())
-                If currentServerName = x Then
+                Dim serverName = LCase(R("ServerName").ToString())
+                If currentServerName = serverName Then
                     Dim instName As String = ""
                     If Not R("InstanceName") Is Nothing Then
                         instName = R("InstanceName").ToString()
-                        CType(Application.OpenForms("mainForm"), mainForm)._logFile($"  {x}\{instName}", True)
+                        CType(Application.OpenForms("mainForm"), mainForm)._logFile($"  {serverName}\{instName}", True)
                         If LCase(instName) = LCase(instanceName) Then
-                            __serverName = x
+                            __serverName = serverName
                             υπαρχειInstancePRINONIA = True
                             Exit Function
                         End If
@@ -47,7 +47,7 @@ Module mdl_DataBasePRINONIA
         Try
             ' Only the count is used. A value above zero means the PRINONIA database is attached to
             ' the instance.
-            Dim MyCommandString As String = $"SELECT count(*) FROM master.dbo.sysdatabases WHERE [name] = '{"PRINONIA"}'"
+            Dim MyCommandString As String = "SELECT count(*) FROM master.dbo.sysdatabases WHERE [name] = 'PRINONIA'"
             Dim MasterConn As String = φερεConnectionString(fullInstanceName, "Master")
             ' Passing "0" as the error string makes a failed query read as "not found". A
             ' non-numeric result throws, and the Catch below also turns that into False.
@@ -85,14 +85,12 @@ Module mdl_DataBasePRINONIA
     ''' the connection and clears its pool.
     ''' </summary>
     Public Function SQLExecuteFromStringReturnFirstValueOrError(conStr As String, MyCommandString As String, ΝαΕπιστρέψωΜήνυμαΛάθους As Boolean, ReturnErrorString As String) As String
-        Dim conStringSys As String = conStr
         Dim myConnection As New SqlConnection
         Dim myCommand As New SqlCommand
-        myConnection.ConnectionString = conStringSys
+        myConnection.ConnectionString = conStr
         myCommand.CommandType = CommandType.Text
         myCommand.CommandText = MyCommandString
         myCommand.Connection = myConnection
-        Dim rowsAffected As Integer
         Dim state As ConnectionState = myConnection.State
         Try
             If myConnection.State = ConnectionState.Closed Then
@@ -100,11 +98,11 @@ Module mdl_DataBasePRINONIA
             End If
 
             Dim scalar As Object = myCommand.ExecuteScalar()
-            Dim resultScaler As String
+            Dim resultScalar As String
             Try
-                resultScaler = scalar.ToString()
+                resultScalar = scalar.ToString()
             Catch ex As Exception
-                resultScaler = ""
+                resultScalar = ""
             End Try
 
 
@@ -113,10 +111,10 @@ Module mdl_DataBasePRINONIA
                 SqlConnection.ClearPool(myConnection)
             End If
 
-            Return resultScaler
+            Return resultScalar
         Catch ex As Exception
             If ΝαΕπιστρέψωΜήνυμαΛάθους Then
-                MsgBox(ex.Message.ToString())
+                MsgBox(ex.Message)
             End If
             myConnection.Close()
             SqlConnection.ClearPool(myConnection)
@@ -127,26 +125,24 @@ Module mdl_DataBasePRINONIA
         End Try
     End Function
 
-    Public Function ExecuteNonQuery(Adam2ConnSTR As String, cmdFileTXT As String, Optional μεΜηνυματα As Boolean = True) As Boolean
-        Dim conStringSys As String = Adam2ConnSTR
+    Public Function ExecuteNonQuery(conStr As String, cmdFileTXT As String, Optional μεΜηνυματα As Boolean = True) As Boolean
         Dim myConnection As New SqlConnection
         Dim myCommand As New SqlCommand
-        myConnection.ConnectionString = conStringSys
+        myConnection.ConnectionString = conStr
         myCommand.CommandType = CommandType.Text
         myCommand.CommandText = cmdFileTXT
         myCommand.Connection = myConnection
         ' Zero removes the command time limit, so a long RESTORE is not cut off.
         myCommand.CommandTimeout = 0
-        Dim rowsAffected As Integer
         Dim state As ConnectionState = myConnection.State
         Try
             myConnection.Open()
             SqlConnection.ClearPool(myConnection)
-            rowsAffected = myCommand.ExecuteNonQuery()
+            myCommand.ExecuteNonQuery()
             Return True
         Catch ex As Exception
             If μεΜηνυματα Then
-                MsgBox(ex.Message.ToString())
+                MsgBox(ex.Message)
             End If
             Return False
         Finally
@@ -162,8 +158,8 @@ Module mdl_DataBasePRINONIA
     Public Function δημιουργιαΝεαςΒασηςADA_αποAdam2BAK(ByVal serverName As String, ByVal instanceName As String, ByVal pathFNbak As String, ByVal prinoniaPath As String) As Boolean
         Try
             Dim _newPRINONIAName As String = "PRINONIA"
-            Dim path1 As String = $"{prinoniaPath}\SQLData"
-            Dim dbs() As String = Directory.GetFiles(path1, "prinonia*.mdf", SearchOption.TopDirectoryOnly)
+            Dim sqlDataPath As String = $"{prinoniaPath}\SQLData"
+            Dim dbs() As String = Directory.GetFiles(sqlDataPath, "prinonia*.mdf", SearchOption.TopDirectoryOnly)
             If dbs.Length > 0 Then
                 Do
                     For i As Integer = 0 To dbs.Length - 1
@@ -179,20 +175,20 @@ Module mdl_DataBasePRINONIA
             ' The backup must contain the logical files adam2 and adam2_log. For example, with
             ' prinoniaPath C:\App and the name PRINONIA, the data file goes to
             ' C:\App\SQLData\PRINONIA.mdf. STATS = 5 reports progress every 5 percent.
-            Dim βάση0 As String = " 
+            Dim εντολήRestore As String = " 
                                     RESTORE DATABASE [PRINONIA] FROM  DISK = N'{0}' WITH  FILE = 1
                                     ,  MOVE N'adam2'     TO N'{1}\SQLData\{2}.mdf'
                                     ,  MOVE N'adam2_log' TO N'{1}\SQLData\{2}_log.ldf'
                                     ,  NOUNLOAD,  STATS = 5
                                 "
 
-            βάση0 = String.Format(βάση0, Replace(pathFNbak, "'", "''"), Replace(prinoniaPath, "'", "''"), _newPRINONIAName)
+            εντολήRestore = String.Format(εντολήRestore, Replace(pathFNbak, "'", "''"), Replace(prinoniaPath, "'", "''"), _newPRINONIAName)
 
             ' The restore runs from master, since a database cannot be restored while connected to
             ' itself.
-            Dim εντολήMaster As String = φερεConnectionString(fullInstanceName, "Master")
+            Dim MasterConn As String = φερεConnectionString(fullInstanceName, "Master")
 
-            Dim success As Boolean = ExecuteNonQuery(εντολήMaster, βάση0, True)
+            Dim success As Boolean = ExecuteNonQuery(MasterConn, εντολήRestore, True)
 
             Return success
         Catch ex As Exception
