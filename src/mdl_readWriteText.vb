@@ -13,8 +13,7 @@ Module mdl_readWriteText
     Function ProcessRead(ByVal filePath As String) As String
         If Not System.IO.File.Exists(filePath) Then Return ""
         Try
-            Dim text As String = ReadText(filePath)
-            Return text
+            Return ReadText(filePath)
         Catch ex As Exception
             ' The exception message is returned in place of the file content.
             Return ex.Message
@@ -25,13 +24,11 @@ Module mdl_readWriteText
         Using FS As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read, 4096, True)
             Dim sb As New StringBuilder
             Dim b(4095) As Byte
-            Dim temp = FS.Read(b, 0, b.Length)
-            Dim str As String
-            While temp <> 0
+            Dim bytesRead = FS.Read(b, 0, b.Length)
+            While bytesRead <> 0
                 ' Each chunk is decoded from code page 1253, in which ProcessWrite writes.
-                str = System.Text.Encoding.GetEncoding(1253).GetString(b, 0, temp)
-                sb.Append(str)
-                temp = FS.Read(b, 0, b.Length)
+                sb.Append(System.Text.Encoding.GetEncoding(1253).GetString(b, 0, bytesRead))
+                bytesRead = FS.Read(b, 0, b.Length)
             End While
 
             Return sb.ToString
