@@ -38,7 +38,7 @@ Public Class xf_στοιχειαΑδειαςΧρησης
                     ' Digits 1–8 are weighted 256 down to 2, and the ninth is the check digit.
                     ' Example: 123456783 sums to 1004, and 1004 mod 11 is 3, matching the last
                     ' digit.
-                    Dim Afm_S As Object = CInt(Mid(MyAfm, 1, 1)) * 256
+                    Dim Afm_S As Integer = CInt(Mid(MyAfm, 1, 1)) * 256
                     Afm_S = Afm_S + CInt(Mid(MyAfm, 2, 1)) * 128
                     Afm_S = Afm_S + CInt(Mid(MyAfm, 3, 1)) * 64
                     Afm_S = Afm_S + CInt(Mid(MyAfm, 4, 1)) * 32
@@ -47,13 +47,12 @@ Public Class xf_στοιχειαΑδειαςΧρησης
                     Afm_S = Afm_S + CInt(Mid(MyAfm, 7, 1)) * 4
                     Afm_S = Afm_S + CInt(Mid(MyAfm, 8, 1)) * 2
 
-                    Dim Afm_Mod As Object = Afm_S - (Int(Afm_S / 11) * 11)
+                    Dim Afm_Mod As Integer = Afm_S - (Int(Afm_S / 11) * 11)
 
                     ' A remainder of 10 counts as check digit 0.
                     If Afm_Mod = 10 Then Afm_Mod = 0
 
                     If (CStr(Afm_Mod) = Mid(MyAfm, 9, 1)) Then ' Θέτουμε την σύγκριση του τελευταίου χαρακτήρα του ΑΦΜ με το θετικό αποτέλεσμα στο αποτέλεσμα της συνάρτησης
-                        MyAfm = MyAfm
                         ΈλεγχοςΟρθότηταςΑΦΜ = True
                     End If
                 End If
