@@ -11,7 +11,7 @@ Public Class UpdateJobTests
 
   <Fact>
   Public Sub InstallUpdateFetchesMissingAndOlderFilesAndKeepsCurrentOnes()
-    PrepareProgramFolder(withConnections:=True)
+    PrepareProgramFolder()
     Dim older = Path.Combine(ProgramFolder, "Setups", "Adam2.bak")
     Dim current = Path.Combine(ProgramFolder, "Reports", "Invoice.rpt")
     WriteLocal(older, "old backup", New DateTime(2026, 11, 1, 8, 0, 0))
@@ -47,39 +47,29 @@ Public Class UpdateJobTests
   End Sub
 
   <Fact>
-  Public Sub SingleFileDownloadsTheSqlSetupOnlyWhenItIsAbsent()
-    PrepareProgramFolder(withConnections:=False)
-    Dim setup = Path.Combine(ProgramFolder, "Setups", "SQLEXPR_x64_ENU.exe")
+  Public Sub SingleFileDownloadsTheSqlSetupOnlyWhenItIsAbsentIntoTheProgramFolderOnTheSystemDrive()
+    Dim systemDrive = Path.Combine(Path.GetTempPath(), "pelratec-drive-" & Guid.NewGuid().ToString("N"))
+    Dim setup = Path.Combine(systemDrive, "dc", "PrinoniaWeb", "Setups", "SQLEXPR_x64_ENU.exe")
 
     Using server As New UpdateServer()
       server.Serve("SQLEXPR_x64_ENU.exe", "first setup")
-      Assert.Equal(0, RunPelraTec("", "SQLEXPR_x64_ENU.exe.deploy"))
+      Assert.Equal(0, RunPelraTec(systemDrive, "SQLEXPR_x64_ENU.exe.deploy"))
       Assert.Equal("first setup", File.ReadAllText(setup))
 
       server.Serve("SQLEXPR_x64_ENU.exe", "second setup")
-      Assert.Equal(0, RunPelraTec("", "SQLEXPR_x64_ENU.exe.deploy"))
-    End Using
-    Assert.Equal("first setup", File.ReadAllText(setup))
-  End Sub
-
-  <Fact>
-  Public Sub SingleFileGoesToTheProgramFolderOnTheSystemDrive()
-    Dim systemDrive = Path.Combine(Path.GetTempPath(), "pelratec-drive-" & Guid.NewGuid().ToString("N"))
-    Using server As New UpdateServer()
-      server.Serve("SQLEXPR_x64_ENU.exe", "setup")
       Assert.Equal(0, RunPelraTec(systemDrive, "SQLEXPR_x64_ENU.exe.deploy"))
     End Using
-    Assert.Equal("setup", File.ReadAllText(Path.Combine(systemDrive, "dc", "PrinoniaWeb", "Setups", "SQLEXPR_x64_ENU.exe")))
+    Assert.Equal("first setup", File.ReadAllText(setup))
     Directory.Delete(systemDrive, True)
   End Sub
 
-  ''' <summary>A clean program folder with an afm.txt, so that the ΑΦΜ dialog stays shut, and, when
-  ''' asked, with connections.xml, so that the database step is skipped.</summary>
-  Private Shared Sub PrepareProgramFolder(withConnections As Boolean)
+  ''' <summary>A clean program folder with an afm.txt, so that the ΑΦΜ dialog stays shut, and with
+  ''' connections.xml, so that the database step is skipped.</summary>
+  Private Shared Sub PrepareProgramFolder()
     If Directory.Exists(ProgramFolder) Then Directory.Delete(ProgramFolder, True)
     Directory.CreateDirectory(ProgramFolder)
     File.WriteAllText(Path.Combine(ProgramFolder, "afm.txt"), "123456783")
-    If withConnections Then File.WriteAllText(Path.Combine(ProgramFolder, "connections.xml"), "<NewDataSet />")
+    File.WriteAllText(Path.Combine(ProgramFolder, "connections.xml"), "<NewDataSet />")
   End Sub
 
   Private Shared Sub WriteLocal(fileName As String, text As String, lastWrite As DateTime)
